@@ -358,7 +358,7 @@ Public Class frmStart
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Dim DataView1 As DataView
-        ' Rows are written sorted by ListID, not in the order shown in the tree.
+        ' The rows are written in the order and nesting that the tree shows, see WriteDataToFile.
         DataView1 = New DataView(dtServices, "", "ListID", DataViewRowState.CurrentRows)
         WriteDataToFile(DataView1)
         _DataChange = False
@@ -498,6 +498,68 @@ Public Class frmStart
 #End Region
 
 #Region "  DataTable"
+
+    ''' <summary>
+    ''' Reads the list file, one entry a line as GetLineToWrite writes it: "Typ;Command;Bezeichnung".
+    ''' Each line gets the next ListID from 1. The lines after a group line (Typ 3 or 5) up to its
+    ''' end line ("4;;" or "6;;") get the group's ListID as parent, and the end line is kept as the
+    ''' group-end row with that parent. Without a file the list stays empty.
+    ''' </summary>
+    Private Function FillData(ByVal dt As DataTable) As DataTable
+        Dim sFile As String
+        Dim sFields() As String
+        Dim iCounter As Integer = 0
+        Dim iParent As Integer = 0
+        Try
+            sFile = _AppPath & "\" & _FileName
+            If Not File.Exists(sFile) Then Return dt
+
+            For Each sLine As String In File.ReadAllLines(sFile)
+                If sLine.Trim = "" Then Continue For
+                sFields = sLine.Split(New Char() {";"c}, 3)
+                If sFields.Length < 3 Then ReDim Preserve sFields(2)
+                iCounter += 1
+
+                Select Case CInt(sFields(0))
+                    Case Enum_Typ.ServiceGruppe, Enum_Typ.ProgrammGruppe
+                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, 0)
+                        iParent = iCounter
+                    Case Enum_Typ.ServiceGruppeEnde, Enum_Typ.ProgrammGruppeEnde
+                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, iParent)
+                        iParent = 0
+                    Case Else
+                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, iParent)
+                End Select
+            Next
+        Catch ex As Exception
+            ShowMessageBox(Me.Text, "frmStart:FillData:" & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
+        Return dt
+    End Function
+
+    ''' <summary>
+    ''' Moves and drag and drop change only the tree, so the file follows the tree: each node's
+    ''' line, a group's children right after it, then the group's end line. dv holds the rows that
+    ''' GetLineToWrite reads. The display is then rebuilt from the file.
+    ''' </summary>
+    Private Sub WriteDataToFile(ByVal dv As DataView)
+        Dim sLine As String
+        Try
+            Using sw As New StreamWriter(_AppPath & "\" & _FileName, False)
+                For Each node As TreeNode In tvListe.Nodes
+                    sw.WriteLine(GetLineToWrite(node.Tag, False))
+                    For Each child As TreeNode In node.Nodes
+                        sw.WriteLine(GetLineToWrite(child.Tag, False))
+                    Next
+                    sLine = GetLineToWrite(node.Tag, True)
+                    If sLine <> "" Then sw.WriteLine(sLine)
+                Next
+            End Using
+            GenAnzeige()
+        Catch ex As Exception
+            ShowMessageBox(Me.Text, "frmStart:WriteDataToFile:" & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Swaps the ListIDs of two rows, using ListID 0 as a parking value. Example: oldNr 3 and newNr
@@ -752,8 +814,8 @@ Public Class frmStart
     End Function
 
     ''' <summary>
-    ''' When sSub is given, the new item is added to cmsNotify first and then to sSub. A
-    ''' ToolStripItem has only one owner, so the second Add moves it into the submenu. With bSub
+    ''' When sSub is given, the new item goes into its submenu only, otherwise into cmsNotify. A
+    ''' ToolStripItem has only one owner (Mono would keep it in both collections). With bSub
     ''' set, the new item becomes the current group through the ByRef sSub.
     ''' </summary>
     Private Sub WriteKontextMenuEintrag(ByVal sBezeichnung As String, ByVal EventName As String, Optional ByVal bSub As Boolean = False, Optional ByRef sSub As ToolStripMenuItem = Nothing)
@@ -768,10 +830,10 @@ Public Class frmStart
                 AddHandler .Click, AddressOf cmsNotify_Click_Auswertung
             End With
 
-            Me.cmsNotify.Items.Add(mnuItem)
-
             If Not sSub Is Nothing Then
                 sSub.DropDownItems.Add(mnuItem)
+            Else
+                Me.cmsNotify.Items.Add(mnuItem)
             End If
 
 

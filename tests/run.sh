@@ -1,0 +1,22 @@
+#!/bin/bash
+# Builds the program, its stand-ins and the tests, and runs the tests under Mono (Xvfb when no
+# DISPLAY is set). Ends with "N passed, N failed"; exits non-zero when a test fails.
+cd "$(dirname "$0")/.."
+dotnet build tests/MyStarter24.Tests/MyStarter24.Tests.vbproj -nologo -v q || exit 1
+dotnet build stubs/AutoUpdate24/AutoUpdate24.vbproj -nologo -v q || exit 1
+if [ -z "$DISPLAY" ]; then
+  Xvfb :25 -screen 0 1024x768x24 >/dev/null 2>&1 & xvfb=$!
+  export DISPLAY=:25
+  sleep 1
+fi
+export MONO_IOMAP=all PATH="$PWD/stubs:$PATH"
+export MYSTARTER24_BROWSER_LOG="${TMPDIR:-/tmp}/mystarter24-tests/browser.log"
+runner="$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe)"
+timeout 1200 mono "$runner" tests/MyStarter24.Tests/bin/Debug/net48/MyStarter24.Tests.dll -noshadow -noappdomain -parallel none | tee /tmp/mystarter24-tests.log
+status=${PIPESTATUS[0]}
+[ -n "$xvfb" ] && kill "$xvfb" 2>/dev/null
+total=$(grep -o 'Total: [0-9]*' /tmp/mystarter24-tests.log | grep -o '[0-9]*')
+failed=$(grep -o 'Failed: [0-9]*' /tmp/mystarter24-tests.log | grep -o '[0-9]*')
+errors=$(grep -o 'Errors: [0-9]*' /tmp/mystarter24-tests.log | grep -o '[0-9]*')
+echo "$((total - failed)) passed, $((failed + errors)) failed"
+exit $status
