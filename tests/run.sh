@@ -12,7 +12,9 @@ fi
 export MONO_IOMAP=all PATH="$PWD/stubs:$PATH"
 export MYSTARTER24_BROWSER_LOG="${TMPDIR:-/tmp}/mystarter24-tests/browser.log"
 runner="$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe)"
-timeout 1200 mono "$runner" tests/MyStarter24.Tests/bin/Debug/net48/MyStarter24.Tests.dll -noshadow -noappdomain -parallel none | tee /tmp/mystarter24-tests.log
+# The runner runs from the test folder, so that the program finds its files beside the "exe".
+cp "$(dirname "$runner")"/* tests/MyStarter24.Tests/bin/Debug/net48/
+timeout 1200 mono tests/MyStarter24.Tests/bin/Debug/net48/xunit.console.exe tests/MyStarter24.Tests/bin/Debug/net48/MyStarter24.Tests.dll -noshadow -noappdomain -parallel none | tee /tmp/mystarter24-tests.log
 status=${PIPESTATUS[0]}
 [ -n "$xvfb" ] && kill "$xvfb" 2>/dev/null
 total=$(grep -o 'Total: [0-9]*' /tmp/mystarter24-tests.log | grep -o '[0-9]*')

@@ -38,6 +38,7 @@ Friend Module UI
     ''' </summary>
     Friend Function Start(ByVal ParamArray list() As String) As frmStart
         File.WriteAllLines(ListFile, list)
+        File.Delete(ConfigFile)
         Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run").Close()
         If Environment.GetEnvironmentVariable("MYSTARTER24_SERVICES") <> Store Then Services()
         Return Reopen()
@@ -82,9 +83,10 @@ Friend Module UI
     End Function
 
     ''' <summary>
-    ''' Runs act; the n-th modal window that opens meanwhile is handed to answers(n), and its text
-    ''' ("caption: message") is returned. A window beyond the answers is closed, so the test fails on
-    ''' the count instead of hanging.
+    ''' Runs act; the n-th modal window that opens meanwhile, nested ones included, is handed to
+    ''' answers(n), and its text ("caption: message") is returned. An answer runs from the window's
+    ''' message queue, so a window it opens in turn gets the next answer. A window beyond the answers
+    ''' is closed, so the test fails on the texts instead of hanging.
     ''' </summary>
     Friend Function Answer(ByVal act As Action, ByVal ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim texts As New List(Of String)
@@ -92,10 +94,10 @@ Friend Module UI
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If dialog.Modal AndAlso dialog.Visible AndAlso handled.Add(dialog) Then
+                                       If dialog.Modal AndAlso dialog.Visible AndAlso dialog.IsHandleCreated AndAlso handled.Add(dialog) Then
                                            Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                            texts.Add(dialog.Text & If(message Is Nothing, "", ": " & CStr(message.GetValue(dialog))))
-                                           If texts.Count <= answers.Length Then answers(texts.Count - 1)(dialog) Else dialog.Close()
+                                           If texts.Count <= answers.Length Then dialog.BeginInvoke(answers(texts.Count - 1), dialog) Else dialog.Close()
                                        End If
                                    Next
                                End Sub
@@ -114,6 +116,13 @@ Friend Module UI
     ''' </summary>
     Friend Function Press(ByVal result As DialogResult) As Action(Of Form)
         Return Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = result).PerformClick()
+    End Function
+
+    ''' <summary>
+    ''' A new entry through btnNew and frmEintrag, filled and saved by fill.
+    ''' </summary>
+    Friend Function NewEntry(ByVal form As frmStart, ByVal fill As Action(Of frmEintrag)) As List(Of String)
+        Return Answer(Sub() form.btnNew.PerformClick(), Sub(dialog) fill(CType(dialog, frmEintrag)))
     End Function
 
     Friend Function Controls(Of T As Control)(ByVal root As Control) As List(Of T)
