@@ -23,7 +23,7 @@ mkdir -p "$serve"
 cp -r stubs/update/. "$serve/"
 cp stubs/AutoUpdate24/bin/Debug/net48/AutoUpdate24.exe "$serve/_software/"
 port="${MYSTARTER24_UPDATE_PORT:-8024}"
-python3 stubs/updateserver.py "$serve" "$port" & pids="$!"
+python3 stubs/updateserver.py "$serve" "$port" 2>/dev/null & pids="$!"
 export http_proxy="http://127.0.0.1:$port"
 
 if [ -z "$DISPLAY" ]; then

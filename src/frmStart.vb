@@ -436,7 +436,12 @@ Public Class frmStart
     End Sub
 
     Private Sub llblWebpage_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblWebpage.LinkClicked
-        System.Diagnostics.Process.Start("http://www.toolsite.example")
+        ' Mono 6.6 and later no longer hand a URL to xdg-open by themselves (mono/mono#19836).
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", "http://www.toolsite.example")
+        Else
+            System.Diagnostics.Process.Start("http://www.toolsite.example")
+        End If
     End Sub
 
     Private Sub cbxStartUP_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxStartUP.CheckedChanged

@@ -97,7 +97,19 @@ Friend Module UI
                                        If dialog.Modal AndAlso dialog.Visible AndAlso dialog.IsHandleCreated AndAlso handled.Add(dialog) Then
                                            Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                            texts.Add(dialog.Text & If(message Is Nothing, "", ": " & CStr(message.GetValue(dialog))))
-                                           If texts.Count <= answers.Length Then dialog.BeginInvoke(answers(texts.Count - 1), dialog) Else dialog.Close()
+                                           If texts.Count <= answers.Length Then
+                                               Dim reply As Action(Of Form) = answers(texts.Count - 1)
+                                               dialog.BeginInvoke(New Action(Sub()
+                                                                                 Try
+                                                                                     reply(dialog)
+                                                                                 Catch ex As Exception
+                                                                                     texts.Add("answer failed: " & ex.Message)
+                                                                                     dialog.Close()
+                                                                                 End Try
+                                                                             End Sub))
+                                           Else
+                                               dialog.Close()
+                                           End If
                                        End If
                                    Next
                                End Sub
@@ -115,7 +127,7 @@ Friend Module UI
     ''' Clicks the button of a message box that gives this result.
     ''' </summary>
     Friend Function Press(ByVal result As DialogResult) As Action(Of Form)
-        Return Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = result).PerformClick()
+        Return Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = result OrElse b.Text.Replace("&", "") = result.ToString()).PerformClick()
     End Function
 
     ''' <summary>
