@@ -234,6 +234,7 @@ Partial Class frmStart
         Me.tvListe.Name = "tvListe"
         Me.tvListe.SelectedImageIndex = 0
         Me.tvListe.Size = New System.Drawing.Size(557, 308)
+        Me.tvListe.ContextMenuStrip = Me.cmsTreeView
         Me.tvListe.TabIndex = 17
         '
         'cmsTreeView

@@ -433,6 +433,7 @@ Public Class frmStart
 
     Private Sub btnverwerfen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnverwerfen.Click
         GenAnzeige()
+        _DataChange = False
     End Sub
 
     Private Sub llblWebpage_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llblWebpage.LinkClicked

@@ -85,7 +85,8 @@ Friend Module UI
     ''' <summary>
     ''' Runs act; the n-th modal window that opens meanwhile, nested ones included, is handed to
     ''' answers(n), and its text ("caption: message") is returned. An answer runs from the window's
-    ''' message queue, so a window it opens in turn gets the next answer. A window beyond the answers
+    ''' message queue, so a window it opens in turn gets the next answer; a window shown again counts
+    ''' anew. A window beyond the answers
     ''' is closed, so the test fails on the texts instead of hanging.
     ''' </summary>
     Friend Function Answer(ByVal act As Action, ByVal ParamArray answers() As Action(Of Form)) As List(Of String)
@@ -95,6 +96,7 @@ Friend Module UI
         AddHandler timer.Tick, Sub()
                                    For Each dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If dialog.Modal AndAlso dialog.Visible AndAlso dialog.IsHandleCreated AndAlso handled.Add(dialog) Then
+                                           AddHandler dialog.VisibleChanged, Sub() If Not dialog.Visible Then handled.Remove(dialog)
                                            Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                                            texts.Add(dialog.Text & If(message Is Nothing, "", ": " & CStr(message.GetValue(dialog))))
                                            If texts.Count <= answers.Length Then
@@ -124,10 +126,10 @@ Friend Module UI
     End Function
 
     ''' <summary>
-    ''' Clicks the button of a message box that gives this result.
+    ''' Clicks the button of a message box that is labelled with this result.
     ''' </summary>
     Friend Function Press(ByVal result As DialogResult) As Action(Of Form)
-        Return Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.DialogResult = result OrElse b.Text.Replace("&", "") = result.ToString()).PerformClick()
+        Return Sub(dialog) Controls(Of Button)(dialog).First(Function(b) b.Text.Replace("&", "") = result.ToString()).PerformClick()
     End Function
 
     ''' <summary>
