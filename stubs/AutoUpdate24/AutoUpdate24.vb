@@ -1,6 +1,5 @@
 ' Stand-in for the updater AutoUpdate24.exe (not the real one): appends the A= and F= arguments it
 ' was started with, as one line, to AutoUpdate24.log beside itself.
-Imports System.IO
 
 Module AutoUpdate24
     Sub Main(ByVal args() As String)

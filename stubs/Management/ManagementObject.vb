@@ -1,8 +1,6 @@
 ' Stand-in for WMI's System.Management (not the real assembly): only what
 ' frmServiceWahl.StartService calls, for Win32_Service objects of the service manager stand-in's
 ' store (StartMode, State, Description of the service named in the path).
-Imports System.Collections.Generic
-Imports System.ServiceProcess
 
 Namespace System.Management
     Public Class InvokeMethodOptions

@@ -1,8 +1,5 @@
 ' Stand-in for the Windows service manager's System.ServiceProcess (not the real assembly): only
 ' what the program calls, working on the service files of ServiceStore.
-Imports System.ComponentModel
-Imports System.IO
-Imports System.Threading
 
 Namespace System.ServiceProcess
     Public Enum ServiceControllerStatus

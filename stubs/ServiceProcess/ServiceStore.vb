@@ -2,9 +2,6 @@
 ' service in a folder, the file named by the service name and holding "Key=Value" lines
 ' (DisplayName, State, StartMode, Description). The folder is MYSTARTER24_SERVICES, else
 ' ~/.mystarter24/services. The System.Management stand-in reads and writes the same files.
-Imports System.Collections.Generic
-Imports System.ComponentModel
-Imports System.IO
 
 Namespace System.ServiceProcess
     Friend Module ServiceStore

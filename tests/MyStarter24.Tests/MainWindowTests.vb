@@ -1,7 +1,3 @@
-Imports System.Linq
-Imports System.Reflection
-Imports System.Threading
-
 Public Class MainWindowTests
     Private Shared Function Texts(ByVal nodes As TreeNodeCollection) As String()
         Return nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray()
@@ -191,7 +187,7 @@ Public Class MainWindowTests
             Tray(form, "mspgr2").PerformClick()
             For i As Integer = 1 To 50
                 If File.Exists(marker) AndAlso File.ReadAllLines(marker).Length = 3 Then Exit For
-                Thread.Sleep(100)
+                Threading.Thread.Sleep(100)
             Next
             Assert.Equal({"p1", "p2", "p3"}, File.ReadAllLines(marker).OrderBy(Function(l) l).ToArray())
         Finally

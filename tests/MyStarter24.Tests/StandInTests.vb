@@ -1,7 +1,3 @@
-Imports System.Linq
-Imports System.Threading
-Imports Microsoft.Win32
-
 Public Class StandInTests
     <Fact>
     Public Sub StartServiceEnablesADisabledTermServiceAndStartsIt()
@@ -66,6 +62,7 @@ Public Class StandInTests
             OpenWindow(form)
             Dim seen As List(Of String) = Answer(Sub() form.mnuUpdate.PerformClick(), Press(DialogResult.Yes))
             Assert.Contains("Verfügbare Version ist: 9.9.9.9", Assert.Single(seen))
+            Assert.True(File.Exists(updater))
             Assert.True(WaitFor(log))
             Assert.Equal("A=MyStarter24 F=MyStarter24.exe", File.ReadAllText(log).Trim())
         Finally
@@ -114,7 +111,7 @@ Public Class StandInTests
     Private Function WaitFor(ByVal file As String) As Boolean
         For i As Integer = 1 To 100
             If IO.File.Exists(file) Then Return True
-            Thread.Sleep(100)
+            Threading.Thread.Sleep(100)
         Next
         Return False
     End Function

@@ -1,8 +1,3 @@
-Imports System.Collections.Generic
-Imports System.Linq
-Imports System.Reflection
-Imports Microsoft.Win32
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
