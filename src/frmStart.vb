@@ -514,6 +514,7 @@ Public Class frmStart
     Private Function FillData(ByVal dt As DataTable) As DataTable
         Dim sFile As String
         Dim sFields() As String
+        Dim iTyp As Integer
         Dim iCounter As Integer = 0
         Dim iParent As Integer = 0
         Try
@@ -526,15 +527,15 @@ Public Class frmStart
                 If sFields.Length < 3 Then ReDim Preserve sFields(2)
                 iCounter += 1
 
-                Select Case CInt(sFields(0))
+                iTyp = CInt(sFields(0))
+                If iTyp = Enum_Typ.ServiceGruppe Or iTyp = Enum_Typ.ProgrammGruppe Then iParent = 0
+                GenerateEntry(sFields(1), sFields(2), iCounter, iTyp, dt, iParent)
+
+                Select Case iTyp
                     Case Enum_Typ.ServiceGruppe, Enum_Typ.ProgrammGruppe
-                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, 0)
                         iParent = iCounter
                     Case Enum_Typ.ServiceGruppeEnde, Enum_Typ.ProgrammGruppeEnde
-                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, iParent)
                         iParent = 0
-                    Case Else
-                        GenerateEntry(sFields(1), sFields(2), iCounter, CInt(sFields(0)), dt, iParent)
                 End Select
             Next
         Catch ex As Exception
@@ -545,8 +546,9 @@ Public Class frmStart
 
     ''' <summary>
     ''' Moves and drag and drop change only the tree, so the file follows the tree: each node's
-    ''' line, a group's children right after it, then the group's end line. dv holds the rows that
-    ''' GetLineToWrite reads. The display is then rebuilt from the file.
+    ''' line, a group's children right after it, then the group's end line. GetLineToWrite reads
+    ''' each line from dtServices, so dv's order is not used. The display is then rebuilt from the
+    ''' file.
     ''' </summary>
     Private Sub WriteDataToFile(ByVal dv As DataView)
         Dim sLine As String

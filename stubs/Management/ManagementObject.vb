@@ -34,7 +34,6 @@ Namespace System.Management
             If i < 0 Or Not path.EndsWith("'") Then Throw New ArgumentException("Invalid object path: " & path)
             _serviceName = path.Substring(i + marker.Length, path.Length - i - marker.Length - 1)
             Dim values As Dictionary(Of String, String) = ServiceStore.Read(_serviceName)
-            Me("Name") = _serviceName
             Me("StartMode") = ServiceStore.Value(values, "StartMode")
             Me("State") = ServiceStore.Value(values, "State")
             Me("Description") = ServiceStore.Value(values, "Description")
