@@ -1,7 +1,7 @@
 Public Class clsUpdate
 
     Private _URLXML As String = "http://www.updates.example/_software/####/update.xml"
-    Private _URLAuto As String = "http://www.updates.example/_software/"
+    Private _URLAuto As String = "https://www.updates.example/_software/"
     Private _NewVersion As String
     Private _FilePath As String
     Private _AutoUpdaterName As String = "AutoUpdate24.exe"
@@ -79,8 +79,9 @@ Public Class clsUpdate
             isFileExists(aFilePath, True)
 
             'neue Datei herunterladen
-            Dim wClient As New System.Net.WebClient
-            wClient.DownloadFile(_URLAuto & _AutoUpdaterName, aFilePath)
+            Using wClient As New System.Net.WebClient
+                wClient.DownloadFile(_URLAuto & _AutoUpdaterName, aFilePath)
+            End Using
 
             GetAutoUpdater = isFileExists(aFilePath, False)
 

@@ -148,10 +148,10 @@ Public Class frmEintrag
                         Case Enum_Typ.ProgrammGruppe
                             rdbProgrammGroup.Checked = True
                             ' Ende der Gruppe
-                        Case Enum_Typ.ServiceGruppeEnde
+                        Case Enum_Typ.ServiceGruppeEnde, Enum_Typ.ProgrammGruppeEnde
                             ' Alles Controls Disablen
                             rdbService.Enabled = False
-                            ' A service group end has no radio button of its own. Every input and
+                            ' A group end has no radio button of its own. Every input and
                             ' the save button are switched off, so the entry can only be viewed.
                             rdbTrennzeichen.Enabled = False
                             rdbServiceGroup.Enabled = False

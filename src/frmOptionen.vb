@@ -19,9 +19,9 @@ Public Class frmOptionen
         cboSprache.Items.Add("English")
         Select Case g_LangID
             Case "EN"
-                cboSprache.SelectedText = "English"
+                cboSprache.SelectedItem = "English"
             Case Else
-                cboSprache.SelectedText = "Deutsch"
+                cboSprache.SelectedItem = "Deutsch"
         End Select
 
         ' A value of "2" means stop and anything else means start. Checking a button here fires

@@ -46,6 +46,7 @@ Public Class frmServiceWahl
                     End If
 
                 End If
+                service.Dispose()
             Next
 
             ''+ Buttons bereitstellen
@@ -77,6 +78,11 @@ Public Class frmServiceWahl
             Else
                 Column.HeaderCell.SortGlyphDirection = SortOrder.Descending
             End If
+
+            ''+ ggf selection treffer setzen
+            For Each row As DataGridViewRow In gvServices.Rows
+                If row.Cells(0).Value = iMarkCounter Then gvServices.CurrentCell = row.Cells(1)
+            Next
 
         Catch ex As Exception
             ShowMessageBox(Me.Text, "frmServiceWahl:frmServiceWahl_Load:" & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -174,11 +180,11 @@ Public Class frmServiceWahl
 
         ' State is the value read when serv was created, not after ChangeStartMode.
         If serv("State") <> "Running" Then
-            Dim svc As ServiceProcess.ServiceController
-            svc = New ServiceProcess.ServiceController("TermService", PC)
-            svc.Start()
-            ' Without a timeout this call blocks until the service reports Running.
-            svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running)
+            Using svc As New ServiceProcess.ServiceController("TermService", PC)
+                svc.Start()
+                ' Waits at most 30 seconds for Running, then throws a TimeoutException.
+                svc.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(30))
+            End Using
         End If
 
         MessageBox.Show(CStr(serv("Description")))

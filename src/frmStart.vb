@@ -1015,18 +1015,17 @@ Public Class frmStart
     ''' </summary>
     Private Sub ChangeServiceState(ByVal ServiceName As String, ByVal ToState As Integer)
         Try
-            Dim sc As ServiceProcess.ServiceController
-
-            sc = New ServiceProcess.ServiceController(ServiceName)
-            If ToState = 0 Then '#0 = stoppen / #1 = starten 
-                If sc.Status <> ServiceControllerStatus.Stopped Then
-                    sc.Stop()
+            Using sc As New ServiceProcess.ServiceController(ServiceName)
+                If ToState = 0 Then '#0 = stoppen / #1 = starten 
+                    If sc.Status <> ServiceControllerStatus.Stopped Then
+                        sc.Stop()
+                    End If
+                Else
+                    If sc.Status <> ServiceControllerStatus.Running Then
+                        sc.Start()
+                    End If
                 End If
-            Else
-                If sc.Status <> ServiceControllerStatus.Running Then
-                    sc.Start()
-                End If
-            End If
+            End Using
         Catch ex As Exception
             ' When the service manager refuses a Start or Stop, its message is usually in
             ' InnerException, so that message is shown instead of the outer one.
@@ -1125,13 +1124,12 @@ Public Class frmStart
     ''' </summary>
     Private Function CheckExistsService(ByVal ServiceName As String) As Boolean
         Try
-            Dim sc As ServiceProcess.ServiceController
-
-            sc = New ServiceProcess.ServiceController(ServiceName)
-            If sc.Status = ServiceControllerStatus.Stopped Then
+            Using sc As New ServiceProcess.ServiceController(ServiceName)
+                If sc.Status = ServiceControllerStatus.Stopped Then
+                    Return True
+                End If
                 Return True
-            End If
-            Return True
+            End Using
         Catch
             Return False
         End Try
@@ -1143,14 +1141,13 @@ Public Class frmStart
     ''' </summary>
     Private Function CheckService(ByVal ServiceName As String) As Boolean
         Try
-            Dim sc As ServiceProcess.ServiceController
-
-            sc = New ServiceProcess.ServiceController(ServiceName)
-            If sc.Status = ServiceControllerStatus.Running Then
-                Return True
-            Else
-                Return False
-            End If
+            Using sc As New ServiceProcess.ServiceController(ServiceName)
+                If sc.Status = ServiceControllerStatus.Running Then
+                    Return True
+                Else
+                    Return False
+                End If
+            End Using
         Catch
             Return False
         End Try
@@ -1169,6 +1166,7 @@ Public Class frmStart
         Dim obj As Object
         regkey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run", True)
         obj = regkey.GetValue(My.Application.Info.ProductName, "")
+        regkey.Close()
         If Not obj Is Nothing Then
             If obj.ToString.Length <> 0 Then
                 obj = obj.ToString.Replace("""", "")
@@ -1189,6 +1187,7 @@ Public Class frmStart
         regkey = My.Computer.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Run") ' as REG_SZ
         ' the path must be quoted to work if containing spaces
         regkey.SetValue(My.Application.Info.ProductName, """" & System.Reflection.Assembly.GetEntryAssembly.Location & """") ' this path is only known at runtime
+        regkey.Close()
     End Sub
 
     Public Sub RemoveFromAutorun()
@@ -1203,6 +1202,7 @@ Public Class frmStart
                 regkey.DeleteValue(My.Application.Info.ProductName)
             End If
         End If
+        regkey.Close()
     End Sub
 
 #End Region

@@ -11,11 +11,12 @@ if [ -z "$DISPLAY" ]; then
 fi
 export MONO_IOMAP=all PATH="$PWD/stubs:$PATH"
 export MYSTARTER24_BROWSER_LOG="${TMPDIR:-/tmp}/mystarter24-tests/browser.log"
-# Update server stand-in with the updater stand-in, reached as the HTTP proxy.
+# Update server stand-in with the updater stand-in, reached as the HTTP proxy; it logs each request.
 export MYSTARTER24_UPDATE_ROOT="${TMPDIR:-/tmp}/mystarter24-tests/update"
 mkdir -p "$MYSTARTER24_UPDATE_ROOT/_software"
 cp stubs/AutoUpdate24/bin/Debug/net48/AutoUpdate24.exe "$MYSTARTER24_UPDATE_ROOT/_software/"
-python3 stubs/updateserver.py "$MYSTARTER24_UPDATE_ROOT" 8124 2>/dev/null & server=$!
+export MYSTARTER24_UPDATE_LOG="${TMPDIR:-/tmp}/mystarter24-tests/update.log"
+python3 stubs/updateserver.py "$MYSTARTER24_UPDATE_ROOT" 8124 2>"$MYSTARTER24_UPDATE_LOG" & server=$!
 export http_proxy="http://127.0.0.1:8124"
 runner="$(find "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48" -name xunit.console.exe)"
 # The runner runs from the test folder, so that the program finds its files beside the "exe".

@@ -7,7 +7,16 @@ Namespace System.ServiceProcess
         Running = 4
     End Enum
 
+    Public Class TimeoutException
+        Inherits SystemException
+
+        Public Sub New(ByVal message As String)
+            MyBase.New(message)
+        End Sub
+    End Class
+
     Public Class ServiceController
+        Inherits Component
         Private _serviceName As String
 
         Public Sub New(ByVal name As String)
@@ -53,8 +62,10 @@ Namespace System.ServiceProcess
             Write(_serviceName, "State", "Stopped")
         End Sub
 
-        Public Sub WaitForStatus(ByVal desiredStatus As ServiceControllerStatus)
+        Public Sub WaitForStatus(ByVal desiredStatus As ServiceControllerStatus, ByVal timeout As TimeSpan)
+            Dim deadline As DateTime = DateTime.UtcNow + timeout
             Do While Status <> desiredStatus
+                If DateTime.UtcNow >= deadline Then Throw New TimeoutException("Time out has expired and the operation has not been completed.")
                 Thread.Sleep(250)
             Loop
         End Sub

@@ -63,6 +63,7 @@ Public Class StandInTests
             Dim seen As List(Of String) = Answer(Sub() form.mnuUpdate.PerformClick(), Press(DialogResult.Yes))
             Assert.Contains("Verfügbare Version ist: 9.9.9.9", Assert.Single(seen))
             Assert.True(File.Exists(updater))
+            Assert.Contains("""CONNECT www.updates.example:443 ", File.ReadAllText(Environment.GetEnvironmentVariable("MYSTARTER24_UPDATE_LOG")))
             Assert.True(WaitFor(log))
             Assert.Equal("A=MyStarter24 F=MyStarter24.exe", File.ReadAllText(log).Trim())
         Finally
