@@ -7,14 +7,6 @@ Namespace System.ServiceProcess
         Running = 4
     End Enum
 
-    Public Class TimeoutException
-        Inherits SystemException
-
-        Public Sub New(ByVal message As String)
-            MyBase.New(message)
-        End Sub
-    End Class
-
     Public Class ServiceController
         Inherits Component
         Private _serviceName As String
