@@ -112,7 +112,6 @@ Public Class clsXMLConfig
         LoadConfig = ""
 
         Try
-            Dim Wert As String
             Dim ConfigFileInfo As New FileInfo(_ConfigFile)
             Dim aConfigFile As String = GetConfigName(Typ)
 

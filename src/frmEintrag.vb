@@ -279,7 +279,6 @@ Public Class frmEintrag
             ' Check: Befehl gefüllt
             If _GewaehlterTyp = Enum_Typ.Programm Or _GewaehlterTyp = Enum_Typ.Service Then
                 If txtBefehl.Text = "" Then
-                    GetLangValue("Err_003", g_dtSprache, "Befehl darf nicht leer sein!")
                     ErrorProvider1.SetError(txtBefehl, GetLangValue("Err_003", g_dtSprache, "Befehl darf nicht leer sein!"))
                     error_found = True
                 Else
@@ -406,16 +405,13 @@ Public Class frmEintrag
 
         Dim ctrl As Control
         Dim mgr As Resources.ResourceManager
-        Dim str_langFile As String
 
         Try
             Select Case langID
                 Case "EN"
                     mgr = New Resources.ResourceManager("MyStarter24.Lang_English", GetType(frmStart).Assembly)
-                    str_langFile = "Lang_English"
                 Case Else
                     mgr = New Resources.ResourceManager("MyStarter24.Lang_Deutsch", GetType(frmStart).Assembly)
-                    str_langFile = "Lang_Deutsch"
             End Select
             ' Check all GUI Elements of the mainwindow
             For Each ctrl In Me.Controls

@@ -16,11 +16,8 @@ Public Class frmServiceWahl
 
     Private Sub frmServiceWahl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            Dim sMess As String
-            Dim aMess As ArrayList
             Dim iCounterList As Integer
             Dim iMarkCounter As Integer
-            aMess = New ArrayList
             iCounterList = 1
             iMarkCounter = -1
 
@@ -33,8 +30,6 @@ Public Class frmServiceWahl
             For Each service As System.ServiceProcess.ServiceController In services
                 GenerateEntry(service.ServiceName, service.DisplayName, iCounterList, _dtServiceList)
 
-                sMess = service.ServiceName & " = " & service.Status.ToString
-                aMess.Add(sMess)
                 iCounterList = iCounterList + 1
 
                 ''+ ggf selection treffer?

@@ -181,7 +181,6 @@ Public Class frmStart
                             ' file name is empty, Process.Start throws, and only a message box
                             ' appears.
                             Dim startInfo As New System.Diagnostics.ProcessStartInfo()
-                            Dim proc As New System.Diagnostics.Process()
                             ' With UseShellExecute off, FileName must be an executable. The whole
                             ' Command value is used as the file name and nothing is split off as
                             ' arguments.
@@ -199,7 +198,6 @@ Public Class frmStart
                             If sender.name.indexof("mspgr") = 0 Then
                                 ' Gruppe
                                 Dim startInfo As New System.Diagnostics.ProcessStartInfo()
-                                Dim proc As New System.Diagnostics.Process()
                                 For Each ts In sender.DropDownItems
                                     ' The same startInfo object is reused for every child. Each
                                     ' Process.Start reads its current FileName, and a failure of
@@ -265,28 +263,20 @@ Public Class frmStart
         Try
             If tvListe.Nodes.Count = 0 Then Exit Sub
 
-            Dim id As Integer
-            Dim parent As Integer
             Dim newNode As TreeNode
             Dim OldNode As TreeNode
-            Dim OldNodeNr As Integer
-            Dim tvw As TreeView
 
-            tvw = tvListe
-            OldNode = tvw.SelectedNode
-            id = OldNode.Tag
-            OldNodeNr = OldNode.Index
+            OldNode = tvListe.SelectedNode
             newNode = OldNode.Clone()
 
             If OldNode.Parent Is Nothing Then
                 If OldNode.Index <> tvListe.Nodes.Count - 1 Then
-                    parent = OldNode.NextNode.Tag
                     ' The old node still holds its slot, so the clone goes in at Index + 2.
                     ' Example: [A, B, C] with B selected becomes [A, B, C, B'], and removing B
                     ' gives [A, C, B']. Clone copies the child nodes too.
                     tvListe.Nodes.Insert(OldNode.Index + 2, newNode)
                     OldNode.Remove()
-                    tvw.SelectedNode = newNode
+                    tvListe.SelectedNode = newNode
                     newNode.ExpandAll()
                     tvListe.Focus()
                     _DataChange = True
@@ -295,10 +285,9 @@ Public Class frmStart
             Else
                 If OldNode.Index = OldNode.Parent.Nodes.Count - 1 Then
                 Else
-                    parent = OldNode.NextNode.Tag
                     OldNode.Parent.Nodes.Insert(OldNode.Index + 2, newNode)
                     OldNode.Remove()
-                    tvw.SelectedNode = newNode
+                    tvListe.SelectedNode = newNode
                     tvListe.Focus()
                     _DataChange = True
                 End If
@@ -314,27 +303,21 @@ Public Class frmStart
     Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         Try
             If tvListe.Nodes.Count = 0 Then Exit Sub
-            Dim id As Integer
-            Dim parent As Integer
             Dim newNode As TreeNode
             Dim OldNode As TreeNode
             Dim OldNodeNr As Integer
-            Dim tvw As TreeView
 
-            tvw = tvListe
-            OldNode = tvw.SelectedNode
-            id = OldNode.Tag
+            OldNode = tvListe.SelectedNode
             OldNodeNr = OldNode.Index
             newNode = OldNode.Clone()
 
             If OldNode.Parent Is Nothing Then
                 If OldNode.Index <> 0 Then
-                    parent = OldNode.PrevNode.Tag
                     ' Inserting at the old index - 1 places the clone before the previous sibling.
                     ' The old node moves to index + 1 and is then removed.
                     tvListe.Nodes.Insert(OldNodeNr - 1, newNode)
                     OldNode.Remove()
-                    tvw.SelectedNode = newNode
+                    tvListe.SelectedNode = newNode
                     newNode.ExpandAll()
                     tvListe.Focus()
                     _DataChange = True
@@ -343,10 +326,9 @@ Public Class frmStart
             Else
                 If OldNode.Index = 0 Then
                 Else
-                    parent = OldNode.PrevNode.Tag
                     OldNode.Parent.Nodes.Insert(OldNodeNr - 1, newNode)
                     OldNode.Remove()
-                    tvw.SelectedNode = newNode
+                    tvListe.SelectedNode = newNode
                     tvListe.Focus()
                     _DataChange = True
                 End If
@@ -610,7 +592,7 @@ Public Class frmStart
 
     Private Sub Show_taskbarNotifier(ByVal Titel As String, ByVal Meldung As String)
         With taskbarNotifier1
-            .Show(Titel, Meldung, Int32.Parse("500"), Int32.Parse("2000"), Int32.Parse("500"))
+            .Show(Titel, Meldung, 500, 2000, 500)
         End With
     End Sub
 
@@ -627,8 +609,6 @@ Public Class frmStart
         ' service states are read after the menu exists, because they are written into its item
         ' texts.
         Try
-            Dim dataViewNotify As DataView
-
             ' Bestehende Einträge löschen
             DelAllContextMenus()
 
@@ -639,15 +619,13 @@ Public Class frmStart
             dtServices = FillData(dtServices)
 
             ' g_ID starts at the number of rows loaded.
-            g_ID = CInt(dtServices.Rows.Count)
+            g_ID = dtServices.Rows.Count
 
             '    Kontextmenüs erstellen
             GenKontextMenuEintraege()
 
             '    Status der Dienste abfragen
             CheckAllServiceStates()
-
-            dataViewNotify = New DataView(dtServices, "", "ListID", DataViewRowState.CurrentRows)
 
             GenerateTree(tvListe, "", False, dtServices, 0)
             tvListe.ExpandAll()
@@ -691,12 +669,11 @@ Public Class frmStart
 
 
             tTS = New ToolStripMenuItem
-            Dim tMnu = tTS
-            With tMnu
+            With tTS
                 .Text = GetLangValue("Text_009", g_dtSprache, "Beenden")
                 .Name = "mnuBeenden"
                 .Visible = True
-                AddHandler tMnu.Click, AddressOf cmsNotify_Click_Auswertung
+                AddHandler .Click, AddressOf cmsNotify_Click_Auswertung
             End With
             Me.cmsNotify.Items.Add(tTS)
         Catch ex As Exception
@@ -714,7 +691,6 @@ Public Class frmStart
         Dim names() As String
         Dim i As Integer
         Try
-            temp = New Object
             itemIndex = 0
 
             ReDim names(Me.cmsNotify.Items.Count - 1)
@@ -800,11 +776,9 @@ Public Class frmStart
                 ' types give an empty string in this mode.
                 sTemp = "4;"
                 sTemp += ";"
-                sTemp = sTemp
             ElseIf Typ = "5" Then 'Programmgruppe
                 sTemp = "6;"
                 sTemp += ";"
-                sTemp = sTemp
             End If
         Else
 
@@ -1070,7 +1044,6 @@ Public Class frmStart
                     Else
                         tsItem.Text = FindDataDtStr(tsItem.Name, "ObjectName", "ObjectName", "Bezeichnung", dtServices) & " - " & _lang_Starten
                         tsItem.Image = ImageListI1.Images.Item("icoStart")
-                        iState = iState + 0
                     End If
                 Else
                     tsItem.Enabled = False
@@ -1081,7 +1054,6 @@ Public Class frmStart
                 tsItem.Enabled = True
                 If tsItem.DropDownItems.Count > 0 Then
                     ' Untermenüs vorhanden
-                    sender = tsItem
                     ' j is the number of children and i is the number of them that are running.
                     j = tsItem.DropDownItems.Count
                     i = 0
@@ -1216,7 +1188,6 @@ Public Class frmStart
     Private Sub GenerateTree(ByVal otv As TreeView, ByVal searchString As String, ByVal filter As Boolean, ByRef DataTableSearch As DataTable, ByVal TreeNr As Integer)
 
         Dim nodeCol As New Collection()
-        Dim ilistid As Long
         Dim icnt As Integer
         Dim newNode As TreeNode
         Dim profile As TreeNode
@@ -1225,9 +1196,6 @@ Public Class frmStart
 
         ' Turn on the BeginUpdate method to prevent the TreeView control
         ' from repainting until filling is complete.
-        ilistid = 1
-
-
         otv.Nodes.Clear()
         otv.BeginUpdate()
 
@@ -1294,11 +1262,7 @@ Public Class frmStart
     ''' </summary>
     Private Sub NewNode(ByVal otv As TreeView, ByVal NewID As Integer, ByVal NewTyp As Integer, ByVal NewBez As String, ByVal NewCommand As String)
         Dim newNode As TreeNode
-        Dim nodeCol As New Collection()
-        Dim ilistid As Long
         Dim bErrDisp As Boolean = False
-
-        ilistid = 1
 
         otv.BeginUpdate()
 
@@ -1326,7 +1290,6 @@ Public Class frmStart
                         .SelectedImageIndex = 7
                 End Select
             End With
-            nodeCol.Add(newNode, CStr(NewID), Nothing, Nothing)
 
         Catch e As Exception
             If (Not bErrDisp) Then
@@ -1514,7 +1477,7 @@ Public Class frmStart
         If TypeOf sender Is TreeView Then
 
             Dim tvwSource As TreeView = CType(sender, TreeView)
-            Dim ptTarget As Point = CType(sender, TreeView).PointToClient(New Point(e.X, e.Y))
+            Dim ptTarget As Point = tvwSource.PointToClient(New Point(e.X, e.Y))
             Dim nodeTarget As TreeNode = tvwSource.GetNodeAt(ptTarget)
             Dim nodeSource As TreeNode
 
@@ -1586,7 +1549,7 @@ Public Class frmStart
     Private Sub mnuUpdate_Click(sender As Object, e As EventArgs) Handles mnuUpdate.Click
         Try
             Dim LUp As New clsUpdate
-            If LUp.Check4Update("mystarter24", String.Format(My.Application.Info.Version.ToString)) Then
+            If LUp.Check4Update("mystarter24", My.Application.Info.Version.ToString) Then
                 LUp.Update_FilePath = AppDomain.CurrentDomain.BaseDirectory & "\"
                 If MessageBox.Show(GetLangValue("Text_017", g_dtSprache, "Eine neue Version ist verfügbar.") & vbNewLine & GetLangValue("Text_018", g_dtSprache, "Verfügbare Version ist: ") & LUp.Update_NewVersion, Me.Text, MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
                     If LUp.GetAutoUpdater Then
