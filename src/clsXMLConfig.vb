@@ -68,7 +68,7 @@ Public Class clsXMLConfig
 
     Public Sub SaveConfig(ByVal typ As ConfigNameTyp, ByVal wert As String)
 
-        Dim aConfigFile As String
+        Dim aConfigName As String
         Dim ixNodeValue As XmlNode
         Dim ixNodeSetting As XmlNode
         Dim ixDocument As XmlDocument
@@ -85,14 +85,14 @@ Public Class clsXMLConfig
 
             ixDocument = New XmlDocument
 
-            aConfigFile = GetConfigName(typ)
+            aConfigName = GetConfigName(typ)
             ixDocument.Load(ConfigFileInfo.FullName)
 
-            ixNodeValue = ixDocument.SelectSingleNode("root/settings/" & aConfigFile)
+            ixNodeValue = ixDocument.SelectSingleNode("root/settings/" & aConfigName)
             ixNodeSetting = ixDocument.SelectSingleNode("root/settings")
 
             If ixNodeValue Is Nothing Then
-                ixNodeValue = ixDocument.CreateNode(XmlNodeType.Element, aConfigFile, "")
+                ixNodeValue = ixDocument.CreateNode(XmlNodeType.Element, aConfigName, "")
                 ixNodeValue.InnerText = wert
                 ixNodeSetting.AppendChild(ixNodeValue)
                 ixDocument.Save(ConfigFileInfo.FullName)
@@ -113,7 +113,7 @@ Public Class clsXMLConfig
 
         Try
             Dim ConfigFileInfo As New FileInfo(_ConfigFile)
-            Dim aConfigFile As String = GetConfigName(Typ)
+            Dim aConfigName As String = GetConfigName(Typ)
 
             If Not ConfigFileInfo.Exists Then
                 Dim docdefault As New XmlDocument
@@ -133,11 +133,11 @@ Public Class clsXMLConfig
 
             Dim ixDocument As New XmlDocument
             ixDocument.Load(ConfigFileInfo.FullName)
-            Dim ixNodeValue As XmlNode = ixDocument.SelectSingleNode("root/settings/" & aConfigFile)
+            Dim ixNodeValue As XmlNode = ixDocument.SelectSingleNode("root/settings/" & aConfigName)
             Dim ixNodeSetting As XmlNode = ixDocument.SelectSingleNode("root/settings")
 
             If ixNodeValue Is Nothing Then
-                ixNodeValue = ixDocument.CreateNode(XmlNodeType.Element, aConfigFile, "")
+                ixNodeValue = ixDocument.CreateNode(XmlNodeType.Element, aConfigName, "")
                 Select Case Typ
                     Case ConfigNameTyp.Sprache
                         ixNodeValue.InnerText = "DE"
@@ -149,7 +149,7 @@ Public Class clsXMLConfig
                 ixNodeSetting.AppendChild(ixNodeValue)
                 ixDocument.Save(ConfigFileInfo.FullName)
             End If
-            LoadConfig = ixDocument.SelectSingleNode("root/settings/" & aConfigFile).InnerText
+            LoadConfig = ixDocument.SelectSingleNode("root/settings/" & aConfigName).InnerText
             ConfigFileInfo = Nothing
         Catch ex As ConfigException
             Throw ex

@@ -29,7 +29,7 @@ Public Class frmEintrag
 
 #End Region
 
-#Region "Proprties"
+#Region "Properties"
     '
     ' Zuweisung vom Aufrufenenden Formular
     '

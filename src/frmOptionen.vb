@@ -168,27 +168,27 @@ Public Class frmOptionen
     ''' finds no difference.
     ''' </summary>
     Private Sub rdbStarten_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdbStarten.CheckedChanged
-        Dim Sprache As String = ""
+        Dim StartTyp As String = ""
         If rdbStarten.Checked Then
-            Sprache = "1"
+            StartTyp = "1"
         Else
-            Sprache = "2"
+            StartTyp = "2"
         End If
-        If Sprache <> g_ServiceGrpStartTyp Then
-            g_ServiceGrpStartTyp = Sprache
+        If StartTyp <> g_ServiceGrpStartTyp Then
+            g_ServiceGrpStartTyp = StartTyp
             _change = True
         End If
     End Sub
 
     Private Sub rdbStoppen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdbStoppen.CheckedChanged
-        Dim Sprache As String = ""
+        Dim StartTyp As String = ""
         If rdbStoppen.Checked Then
-            Sprache = "2"
+            StartTyp = "2"
         Else
-            Sprache = "1"
+            StartTyp = "1"
         End If
-        If Sprache <> g_ServiceGrpStartTyp Then
-            g_ServiceGrpStartTyp = Sprache
+        If StartTyp <> g_ServiceGrpStartTyp Then
+            g_ServiceGrpStartTyp = StartTyp
             _change = True
         End If
     End Sub

@@ -100,19 +100,19 @@ Public Class frmServiceWahl
         End Try
     End Function
 
-    Public Function GenerateEntry(ByVal sServiceName As String, ByVal sBezeichnung As String, ByVal iCounter As Integer, ByRef ORgData As DataTable) As Boolean
+    Public Function GenerateEntry(ByVal sServiceName As String, ByVal sBezeichnung As String, ByVal iCounter As Integer, ByRef OrgData As DataTable) As Boolean
         Try
             Dim drNew As DataRow
             ' On any failure the row is not added, and the method returns False after showing the
             ' message.
-            drNew = ORgData.NewRow
+            drNew = OrgData.NewRow
 
             drNew.Item("ListID") = iCounter
             drNew.Item("Name") = Trim(sBezeichnung)
 
             drNew.Item("Service Name") = Trim(sServiceName)
 
-            ORgData.Rows.Add(drNew)
+            OrgData.Rows.Add(drNew)
             Return True
         Catch ex As Exception
             ShowMessageBox("MyStarter24", "frmServiceWahl:GenerateEntry:" & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

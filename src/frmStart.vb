@@ -135,7 +135,7 @@ Public Class frmStart
                     ' Single Item
                     If sender.text.substring(Len(sender.text) - _lang_Stoppen.Length) = _lang_Stoppen Then
                         ' Start or stop is decided from the text suffix that
-                        ' CheckServiceStatesITems wrote (" - stoppen" or " - starten" in the
+                        ' CheckServiceStatesItems wrote (" - stoppen" or " - starten" in the
                         ' current language). If _lang_Stoppen changes without rebuilding the menu,
                         ' the test reads the wrong action. A text shorter than the suffix throws
                         ' here and ends in the outer handler.
@@ -1012,7 +1012,7 @@ Public Class frmStart
         Dim obj As Object
         Try
             For Each obj In Me.cmsNotify.Items
-                CheckServiceStatesITems(obj)
+                CheckServiceStatesItems(obj)
             Next
         Catch ex As Exception
             ShowMessageBox(Me.Text, "frmStart:CheckAllServiceStates:" & vbNewLine & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1023,9 +1023,9 @@ Public Class frmStart
     ''' iState is passed ByRef so that group children can add up how many of them are running. A
     ''' running service adds 1 and a stopped one adds 0.
     ''' </summary>
-    Private Sub CheckServiceStatesITems(ByVal tsItem As Object, Optional ByRef iState As Integer = 0)
+    Private Sub CheckServiceStatesItems(ByVal tsItem As Object, Optional ByRef iState As Integer = 0)
         Dim SerName As String
-        Dim sender As Object
+        Dim childItem As Object
         Dim j As Object
         Dim i As Integer
         ' The Beenden entry and separators have no service behind them. Separator names start with
@@ -1057,8 +1057,8 @@ Public Class frmStart
                     ' j is the number of children and i is the number of them that are running.
                     j = tsItem.DropDownItems.Count
                     i = 0
-                    For Each sender In tsItem.DropDownItems
-                        CheckServiceStatesITems(sender, i)
+                    For Each childItem In tsItem.DropDownItems
+                        CheckServiceStatesItems(childItem, i)
                     Next
 
                     ' In mode "1", a group offers "stop" only when all children run. In the other
@@ -1190,7 +1190,7 @@ Public Class frmStart
         Dim nodeCol As New Collection()
         Dim icnt As Integer
         Dim newNode As TreeNode
-        Dim profile As TreeNode
+        Dim parentNode As TreeNode
         Dim sBildart As String
         Dim bErrDisp As Boolean = False
 
@@ -1207,8 +1207,8 @@ Public Class frmStart
                     If DataTableSearch.Rows(icnt).Item("ParentListID") = DataTableSearch.Rows(icnt).Item("ListID") Then
                         newNode = otv.Nodes.Add(CStr(DataTableSearch.Rows(icnt).Item("Bezeichnung")))
                     Else
-                        profile = nodeCol(CStr(DataTableSearch.Rows(icnt).Item("ParentListID")))
-                        newNode = profile.Nodes.Add(CStr(DataTableSearch.Rows(icnt).Item("Bezeichnung")))
+                        parentNode = nodeCol(CStr(DataTableSearch.Rows(icnt).Item("ParentListID")))
+                        newNode = parentNode.Nodes.Add(CStr(DataTableSearch.Rows(icnt).Item("Bezeichnung")))
                     End If
                     With newNode
                         .Tag = CStr(DataTableSearch.Rows(icnt).Item("ListID"))

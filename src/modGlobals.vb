@@ -32,21 +32,21 @@ Module modGlobals
     End Function
 
     Public Function GenerateEntry(ByVal sServiceName As String, ByVal sBezeichnung As String, ByVal iCounter As Integer, _
-                                    ByVal Typ As Enum_Typ, ByRef ORgData As DataTable, ByVal iParent As Integer, Optional ByVal ListID As Integer = 0) As Boolean
+                                    ByVal Typ As Enum_Typ, ByRef OrgData As DataTable, ByVal iParent As Integer, Optional ByVal ListID As Integer = 0) As Boolean
         Dim newRow As DataRow
-        Dim dt As DataView
+        Dim dv As DataView
 
         Dim ErrMsg As String
 
         Try
-            newRow = ORgData.NewRow
+            newRow = OrgData.NewRow
 
             ' A nonzero ListID edits an existing entry: any row with that ID is deleted, and the
             ' new row takes over the same ID instead of iCounter.
             If ListID <> 0 Then
-                dt = New DataView(ORgData, "ListID = " & ListID.ToString, "ListID", DataViewRowState.CurrentRows)
-                If dt.Count > 0 Then
-                    dt.Delete(0)
+                dv = New DataView(OrgData, "ListID = " & ListID.ToString, "ListID", DataViewRowState.CurrentRows)
+                If dv.Count > 0 Then
+                    dv.Delete(0)
                 End If
                 iCounter = ListID
             End If
@@ -108,7 +108,7 @@ Module modGlobals
             End Select
 
 
-            ORgData.Rows.Add(newRow)
+            OrgData.Rows.Add(newRow)
             Return True
         Catch ex As Exception
             ' On failure no row is added, and the caller gets False after the message.
@@ -120,17 +120,17 @@ Module modGlobals
     End Function
 
     Public Sub AddColumn(ByVal ColumnName As String, ByRef OrdDT As DataTable, Optional ByVal TypInt As Boolean = False)
-        Dim dcq As DataColumn
+        Dim column As DataColumn
 
-        dcq = New DataColumn(ColumnName)
+        column = New DataColumn(ColumnName)
 
         If TypInt = False Then
-            dcq.DataType = System.Type.GetType("System.String")
+            column.DataType = System.Type.GetType("System.String")
         Else
-            dcq.DataType = System.Type.GetType("System.Int32")
+            column.DataType = System.Type.GetType("System.Int32")
         End If
 
-        OrdDT.Columns.Add(dcq)
+        OrdDT.Columns.Add(column)
     End Sub
 
    
