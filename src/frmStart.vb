@@ -22,9 +22,8 @@ Public Class frmStart
     Private m_node As TreeNode
 
     ''' <summary>
-    ''' These numbers are stored in the Typ column and written as the first field of each line.
-    ''' GenerateTree and GetLineToWrite compare them as the literals "3" to "6", so the values must
-    ''' not change.
+    ''' These numbers are stored in the Typ column and written as the first field of each line, so
+    ''' the values must not change.
     ''' </summary>
     Private Enum Enum_Typ
         Service = 0
@@ -79,10 +78,10 @@ Public Class frmStart
             Try
                 taskbarNotifier1 = New TaskBarNotifier()
                 With taskbarNotifier1
-                    ' Magenta (255, 0, 255) is passed as the transparent colour key of the skin
-                    ' and close bitmaps.
-                    .SetBackgroundBitmap(New Bitmap(My.Resources.skin3), Color.FromArgb(255, 0, 255))
-                    .SetCloseBitmap(New Bitmap(My.Resources.close), Color.FromArgb(255, 0, 255), New Point(280, 57))
+                    ' Magenta is passed as the transparent colour key of the skin and close
+                    ' bitmaps.
+                    .SetBackgroundBitmap(New Bitmap(My.Resources.skin3), Color.Magenta)
+                    .SetCloseBitmap(New Bitmap(My.Resources.close), Color.Magenta, New Point(280, 57))
                     ' Rectangle(X, Y, Width, Height)
                     .TitleRectangle = New Rectangle(150, 57, 125, 28)
                     ' Rectangle(X, Y, Width, Height)
@@ -769,15 +768,15 @@ Public Class frmStart
         If isGruppenEnde = True Then
             Typ = DataView1(0).Item("Typ").ToString
 
-            If Typ = "3" Then 'Gruppe
+            If Typ = CStr(Enum_Typ.ServiceGruppe) Then 'Gruppe
 
 
                 ' A service group (3) closes with "4;;" and a program group (5) with "6;;". Other
                 ' types give an empty string in this mode.
-                sTemp = "4;"
+                sTemp = CStr(Enum_Typ.ServiceGruppeEnde) & ";"
                 sTemp += ";"
-            ElseIf Typ = "5" Then 'Programmgruppe
-                sTemp = "6;"
+            ElseIf Typ = CStr(Enum_Typ.ProgrammGruppe) Then 'Programmgruppe
+                sTemp = CStr(Enum_Typ.ProgrammGruppeEnde) & ";"
                 sTemp += ";"
             End If
         Else
@@ -1203,7 +1202,7 @@ Public Class frmStart
             Try
                 ' Group end rows (Typ 4 and 6) mark group boundaries in the data only and get no
                 ' tree node. Top-level rows have ParentListID equal to ListID.
-                If DataTableSearch.Rows(icnt).Item("Typ") <> "6" And DataTableSearch.Rows(icnt).Item("Typ") <> "4" Then
+                If DataTableSearch.Rows(icnt).Item("Typ") <> Enum_Typ.ProgrammGruppeEnde And DataTableSearch.Rows(icnt).Item("Typ") <> Enum_Typ.ServiceGruppeEnde Then
                     If DataTableSearch.Rows(icnt).Item("ParentListID") = DataTableSearch.Rows(icnt).Item("ListID") Then
                         newNode = otv.Nodes.Add(CStr(DataTableSearch.Rows(icnt).Item("Bezeichnung")))
                     Else
