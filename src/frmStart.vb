@@ -55,6 +55,14 @@ Public Class frmStart
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono does not put the tray icon into components, so it is released here, while the X
+    ''' connection is still open.
+    ''' </summary>
+    Private Sub frmStart_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        NotifyIcon1.Dispose()
+    End Sub
+
     Private Sub frmStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Me.Text = "MyStarter24 - " & String.Format("Version {0}", My.Application.Info.Version.ToString())

@@ -167,8 +167,11 @@ Public Class MainWindowTests
         Dim form As frmStart = Start()
         OpenWindow(form)
         Assert.True(form.Visible)
+        Dim iconReleased As Boolean = False
+        AddHandler form.NotifyIcon1.Disposed, Sub() iconReleased = True
         Tray(form, "mnuBeenden").PerformClick()
         Assert.True(form.IsDisposed)
+        Assert.True(iconReleased)
     End Sub
 
     <Fact>
